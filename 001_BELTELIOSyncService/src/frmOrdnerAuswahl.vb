@@ -158,11 +158,11 @@ Public Class frmOrdnerAuswahl
 
         Try
             Dim aborted = False
+            lblError.Text = String.Empty
 
             For Each cAuftrag In _listAuftraegeAlle
                 Try
                     If Not cAuftrag.Vertretungsplan Is Nothing AndAlso Not cAuftrag.Vertretungsplan.IsReadOnly Then
-                        lblError.Text = String.Empty
                         _log.Debug("Speichern der Einstellungen für ""{0}""", cAuftrag.Vertretungsplan.Name)
 
                         Dim active As Boolean = cAuftrag.chkActive.Checked
