@@ -38,7 +38,7 @@ Public Class clsDownloadManager
     ''' </summary>
     Public Sub Download()
         _dl = New WebClient()
-        _dl.Headers.Add("user-agent", "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0")
+        clsUploadManager.SetHeader(_dl)
         If _bUseProxy Then
             _dl.Proxy = _wbProxy
         End If

@@ -148,7 +148,7 @@ Public Class clsUploadManager
         _dl.OpenRead(_sUploadUrl).Close()
     End Sub
 
-    Private Sub SetHeader(ByRef dl As WebClient)
+    Friend Shared Sub SetHeader(ByRef dl As WebClient)
         If dl.Headers.Item("user-agent") IsNot Nothing Then
             dl.Headers.Item("user-agent") = "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0"
         Else
