@@ -17,6 +17,8 @@ Public Class DienstTests
         For Each sDatei As String In Directory.GetFiles(sBuild)
             File.Copy(sDatei, Path.Combine(_sProgramm, Path.GetFileName(sDatei)))
         Next
+        ' A BralaNia.xml left by a start of the build folder itself is not this test's.
+        File.Delete(Path.Combine(_sProgramm, "BralaNia.xml"))
         clsStubUmgebung.Serverliste(Path.Combine(_sProgramm, "Server.xml"), _cStub.HostName)
     End Sub
 
