@@ -17,8 +17,9 @@ Public Class DienstTests
         For Each sDatei As String In Directory.GetFiles(sBuild)
             File.Copy(sDatei, Path.Combine(_sProgramm, Path.GetFileName(sDatei)))
         Next
-        ' A BralaNia.xml left by a start of the build folder itself is not this test's.
+        ' A BralaNia.xml or BralaNia.log left by a start of the build folder itself is not this test's.
         File.Delete(Path.Combine(_sProgramm, "BralaNia.xml"))
+        File.Delete(Path.Combine(_sProgramm, "BralaNia.log"))
         clsStubUmgebung.Serverliste(Path.Combine(_sProgramm, "Server.xml"), _cStub.HostName)
     End Sub
 
@@ -63,8 +64,9 @@ Public Class DienstTests
                         </SyncServiceSettings>
         xSettings.Save(Path.Combine(_sProgramm, "BralaNia.xml"))
 
-        Dim sAusgabe As String = Starte()
-        Assert.Contains("Anmeldung fehlgeschlagen für Benutzer lehrer", sAusgabe)
+        Starte()
+        ' The log file is UTF-8 whatever the console's encoding.
+        Assert.Contains("Anmeldung fehlgeschlagen für Benutzer lehrer", File.ReadAllText(Path.Combine(_sProgramm, "BralaNia.log")))
         Dim arInhalte = _cStub.Hochgeladen(clsStubUmgebung.JobVertretungsplan).Select(Function(s) File.ReadAllText(s)).ToList()
         Assert.Contains("Plan", arInhalte)
         Assert.Contains("Aushang", arInhalte)
