@@ -247,6 +247,7 @@ Public Class frmOrdnerAuswahl
                 ' takes the most recent page first.
                 _listAuftraegeFirst.InsertRange(0, _listAuftraegeAnzeige)
                 btnLoadPrevious.Visible = True
+                btnLoadPrevious.Top = btnLoadNext.Top
                 flp.Controls.Clear()
                 _listAuftraegeAnzeige.Clear()
                 Dim anzahl As Integer = 0

@@ -52,6 +52,8 @@ Public Class OrdnerAuswahlTests
         _frm.btnLoadNext.PerformClick()
         Assert.Equal("Export 101", Assert.Single(Zeilen()).lblExportName.Text)
         Assert.False(_frm.btnLoadNext.Visible)
+        Assert.True(_frm.btnLoadPrevious.Visible)
+        Assert.Equal(_frm.btnLoadNext.Top, _frm.btnLoadPrevious.Top)
 
         _frm.btnLoadPrevious.PerformClick()
         Assert.Equal(100, Zeilen().Count)
