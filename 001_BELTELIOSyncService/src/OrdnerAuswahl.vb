@@ -50,30 +50,31 @@ Public Class OrdnerAuswahl
 
     Private Sub ChangeFolderClick(ByVal sender As Object, ByVal e As EventArgs) Handles btnChangeFolder.Click
         Try
-            Dim fol As New FolderBrowserDialog()
-            Try
-                ' An existing folder is preselected; an empty or missing path falls back to the
-                ' desktop as root.
-                If Not txtFolder.Text = String.Empty Then
-                    If Directory.Exists(txtFolder.Text) Then
-                        fol.SelectedPath = txtFolder.Text
+            Using fol As New FolderBrowserDialog()
+                Try
+                    ' An existing folder is preselected; an empty or missing path falls back to the
+                    ' desktop as root.
+                    If Not txtFolder.Text = String.Empty Then
+                        If Directory.Exists(txtFolder.Text) Then
+                            fol.SelectedPath = txtFolder.Text
+                        Else
+                            fol.RootFolder = Environment.SpecialFolder.Desktop
+                        End If
                     Else
                         fol.RootFolder = Environment.SpecialFolder.Desktop
                     End If
-                Else
+
+                Catch ex As Exception
+                    _log.Warn(ex)
                     fol.RootFolder = Environment.SpecialFolder.Desktop
+                End Try
+                ' The format resource receives the export name as {0}.
+                fol.Description = String.Format(My.Resources.OrdnerAuswahlFolderDescription, lblExportName.Text)
+
+                If fol.ShowDialog() = DialogResult.OK Then
+                    txtFolder.Text = fol.SelectedPath
                 End If
-
-            Catch ex As Exception
-                _log.Warn(ex)
-                fol.RootFolder = Environment.SpecialFolder.Desktop
-            End Try
-            ' The format resource receives the export name as {0}.
-            fol.Description = String.Format(My.Resources.OrdnerAuswahlFolderDescription, lblExportName.Text)
-
-            If fol.ShowDialog() = DialogResult.OK Then
-                txtFolder.Text = fol.SelectedPath
-            End If
+            End Using
         Catch ex As Exception
             _log.Error("Fehler bei Ordnerauswahl")
             _log.Error(ex)

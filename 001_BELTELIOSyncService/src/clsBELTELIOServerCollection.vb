@@ -50,11 +50,11 @@ Public Class clsBELTELIOServerCollection
     ''' </summary>
     Public Shared Function Load(sPath As String) As clsBELTELIOServerCollection
         If (File.Exists(sPath)) Then
-            Dim sr As New StreamReader(sPath)
-            Dim xser As New XmlSerializer(GetType(clsBELTELIOServerCollection))
-            Dim cImage As clsBELTELIOServerCollection = CType(xser.Deserialize(sr), clsBELTELIOServerCollection)
-            sr.Close()
-            Return cImage
+            Using sr As New StreamReader(sPath)
+                Dim xser As New XmlSerializer(GetType(clsBELTELIOServerCollection))
+                Dim cImage As clsBELTELIOServerCollection = CType(xser.Deserialize(sr), clsBELTELIOServerCollection)
+                Return cImage
+            End Using
         End If
         Return Nothing
     End Function

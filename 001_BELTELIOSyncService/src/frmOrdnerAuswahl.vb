@@ -205,8 +205,8 @@ Public Class frmOrdnerAuswahl
                         End If
                     End If
                 Catch ex As Exception
-                    ' A failing job is logged and skipped without setting aborted, so it alone
-                    ' does not keep the dialog open.
+                    ' A job whose settings could not be saved keeps the dialog open.
+                    aborted = True
                     _log.Error(ex)
                 End Try
 

@@ -174,10 +174,10 @@ Public Class SyncServiceSettings
         If Not IO.File.Exists(sPath) Then
             Return Nothing
         End If
-        Dim fileStream As New IO.StreamReader(sPath)
-        Dim x As XmlSerializer = New XmlSerializer(obj.GetType())
-        obj = x.Deserialize(fileStream)
-        fileStream.Close()
+        Using fileStream As New IO.StreamReader(sPath)
+            Dim x As XmlSerializer = New XmlSerializer(obj.GetType())
+            obj = x.Deserialize(fileStream)
+        End Using
         Return obj
     End Function
 

@@ -136,7 +136,15 @@ Public Class clsUploadManager
             If _bAsync Then
                 _dl.UploadFileAsync(uriDownloadUrl, _lstfiles(i).Path)
             Else
-                _dl.UploadFile(uriDownloadUrl, _lstfiles(i).Path)
+                ' WebClient raises UploadFileCompleted only for async uploads, so a sync upload
+                ' reports its end and its error to FileComplete itself.
+                Dim exUpload As Exception = Nothing
+                Try
+                    _dl.UploadFile(uriDownloadUrl, _lstfiles(i).Path)
+                Catch ex As WebException
+                    exUpload = ex
+                End Try
+                FileComplete(_dl, New System.ComponentModel.AsyncCompletedEventArgs(exUpload, False, Nothing))
             End If
         End If
     End Sub
@@ -163,6 +171,7 @@ Public Class clsUploadManager
         ' Any failure inside the check returns False, so the upload then goes ahead.
         If Not UploadIsInProgress(sPathForSatusFile) Then
             _iFileErrorCount = 0
+            _exLastError = Nothing
             ' The handlers below are attached only to this new client, so each run receives
             ' exactly one of each event.
             _dl = New WebClient()
@@ -189,6 +198,7 @@ Public Class clsUploadManager
                 UploadFile(guidJobKey, _iCurrentUpload)
             Else
                 For iUploadLoop As Integer = 0 To UploadCount - 1
+                    _iCurrentUpload = iUploadLoop
                     UploadFile(guidJobKey, iUploadLoop)
                 Next
             End If
@@ -229,6 +239,8 @@ Public Class clsUploadManager
 
     Private Sub UpdateProgressFiles(iProgress As Integer)
         Try
+            ' Creating over a hidden file is denied, so an existing marker is made normal first.
+            If File.Exists(_fiPathProgressFile.FullName) Then File.SetAttributes(_fiPathProgressFile.FullName, FileAttributes.Normal)
             Using sw As StreamWriter = File.CreateText(_fiPathProgressFile.FullName)
                 sw.WriteLine(iProgress)
             End Using
@@ -251,6 +263,8 @@ Public Class clsUploadManager
 
     Private Sub UpdateProgressFiles(sInfo As String)
         Try
+            ' Creating over a hidden file is denied, so an existing marker is made normal first.
+            If File.Exists(_fiPathProgressFile.FullName) Then File.SetAttributes(_fiPathProgressFile.FullName, FileAttributes.Normal)
             Using sw As StreamWriter = File.CreateText(_fiPathProgressFile.FullName)
                 sw.WriteLine(sInfo)
             End Using
@@ -279,10 +293,12 @@ Public Class clsUploadManager
             _log.Error(ex)
         End Try
 
-        ' Request next files until list is complete
+        ' Request next files until list is complete; in sync mode the loop in Upload sends them.
         If _iCurrentUpload < UploadCount - 1 Then
-            _iCurrentUpload += 1
-            UploadFile(_guidJobKey, _iCurrentUpload)
+            If _bAsync Then
+                _iCurrentUpload += 1
+                UploadFile(_guidJobKey, _iCurrentUpload)
+            End If
         Else
             DeleteProgressFiles()
             RaiseEvent FilesUploadComplete(_guidJobKey, _lstfiles, _bTempFile, _iFileErrorCount, _exLastError)

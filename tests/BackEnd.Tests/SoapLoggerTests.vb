@@ -21,6 +21,8 @@ Public Class SoapLoggerTests
         Assert.True(cAuth.CheckUserAuth("schule", "geheim"))
         cAuth.GetSyncJobs("schule", "geheim", clsStubUmgebung.Kennung.ToString())
         cAuth.GetUserID("schule", "geheim")
+        ' An unknown account gets an empty GetUserIDResult, which is masked like any other.
+        Assert.Equal(String.Empty, cAuth.GetUserID("schule", "falsch"))
 
         Dim sLog As String = String.Join(vbLf, cZiel.Logs)
         Assert.Contains("<CheckUserAuthResult>true</CheckUserAuthResult>", sLog)

@@ -48,9 +48,11 @@ Public Class UploadTests
         Assert.Single(_cStub.Hochgeladen(_guidJob))
     End Sub
 
-    <Fact>
-    Public Sub AsynchronerUploadMeldetJedeDateiUndZaehltFehler()
-        Dim cManager As clsUploadManager = Manager(True, "ohneJob=1", 2)
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub UploadMeldetJedeDateiUndZaehltFehler(ByVal bAsync As Boolean)
+        Dim cManager As clsUploadManager = Manager(bAsync, "ohneJob=1", 2)
         Dim lstGemeldet As New List(Of String)
         Dim iFehler As Integer = -1
         Dim evtFertig As New ManualResetEvent(False)

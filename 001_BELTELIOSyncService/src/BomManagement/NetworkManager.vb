@@ -38,6 +38,8 @@ Namespace BomManagement
                 cWebReq.GetResponse().Close()
                 Return True
             Catch wex As WebException
+                ' An error status comes with a response that holds the connection until closed.
+                If wex.Response IsNot Nothing Then wex.Response.Close()
                 Select Case wex.Status
                     Case WebExceptionStatus.ProtocolError
                         If wex.ToString.IndexOf(CType(407, String)) > -1 Then

@@ -72,7 +72,9 @@ Namespace BomManagement
             If sXml.IndexOf(sStartString, StringComparison.Ordinal) > -1 Then
                 Dim starIndex As Integer = sXml.IndexOf(sStartString, StringComparison.Ordinal) + sStartString.Length
                 Dim endIndex As Integer = sXml.LastIndexOf(sEndString, StringComparison.Ordinal)
-                Return sXml.Replace(sXml.Substring(starIndex, endIndex - starIndex), "*****")
+                ' Without a closing tag after the value, everything behind the opening tag is masked.
+                If endIndex < starIndex Then endIndex = sXml.Length
+                Return sXml.Substring(0, starIndex) & "*****" & sXml.Substring(endIndex)
             Else
                 Return sXml
             End If
@@ -105,6 +107,7 @@ Namespace BomManagement
             Catch ex As Exception
                 _logger.Error("CopyStream failed")
                 _logger.Error(ex)
+                Throw
             End Try
         End Sub
     End Class

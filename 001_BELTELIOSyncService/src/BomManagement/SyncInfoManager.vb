@@ -162,7 +162,9 @@ Namespace BomManagement
             cSyncFolder.Unterordner = bUnterOrdner
             cSyncFolder.AutoUpload = bAutoUpload
             cSyncFolder.LocalFolderPath = sLocalFolderpath
-            SaveSyncFolder(cJob, cSyncFolder)
+            If Not SaveSyncFolder(cJob, cSyncFolder) Then
+                Throw New IOException(String.Format("Einstellungen für ""{0}"" konnten nicht gespeichert werden", cJob.Name))
+            End If
         End Sub
 
         ''' <summary>
@@ -170,20 +172,23 @@ Namespace BomManagement
         ''' </summary>
         ''' <param name="cSyncJob">export, für den settings gesichert werden sollen</param>
         ''' <param name="cSyncFolder">einstellungen, die gesicher werden sollen</param>
-        Public Sub SaveSyncFolder(ByVal cSyncJob As SyncJob, ByVal cSyncFolder As SyncFolder)
+        ''' <returns>False, when struct.txt could not be written</returns>
+        Public Function SaveSyncFolder(ByVal cSyncJob As SyncJob, ByVal cSyncFolder As SyncFolder) As Boolean
             _log.Debug("SaveSyncFolder START")
-            ' Save errors are logged and swallowed, so callers cannot tell whether struct.txt was
-            ' written.
+            ' Save errors are logged and swallowed; the result tells callers whether struct.txt
+            ' was written.
+            SaveSyncFolder = False
             Try
                 Dim sSyncInfoFilePath As String = GetVertretungsplanSyncInfoFilePath(cSyncJob)
                 _log.Debug("Einstellungen speichern unter: {0}", sSyncInfoFilePath)
                 cSyncFolder.Save(sSyncInfoFilePath)
+                SaveSyncFolder = True
             Catch ex As Exception
                 _log.Error("Fehler bei SaveSyncFolder")
                 _log.Error(ex)
             End Try
             _log.Debug("SaveSyncFolder ENDE")
-        End Sub
+        End Function
 #End Region
 
         Public Function CreatePathForRoot(ByVal fs As FileService, ByVal sRootPath As String, ByVal sName As String, ByVal guidJobID As Guid) As String
@@ -227,7 +232,8 @@ Namespace BomManagement
         Public Function CheckForFilesystemUpdates(ByVal fs As FileService, ByRef cSyncJob As SyncJob, cSyncFolder As SyncFolder, sRootPath As String) As Boolean
             ' True on a missing sync state, a different file count, a new file, a changed hash or
             ' a hash the server lacks; False for a deactivated job or an empty or "#" path. A
-            ' missing source folder throws clsExportverzeichnisUngueltigException instead.
+            ' missing or unreadable source folder throws clsExportverzeichnisUngueltigException
+            ' instead.
             Dim bRet As Boolean = False
             _log.Debug("{0} CheckForFilesystemUpdates START", cSyncJob.ID)
 
@@ -409,10 +415,11 @@ Namespace BomManagement
 
                 ' Speichern der Daten in die infodatei
                 cSyncFolder.LastUpload = Date.Now
-                SaveSyncFolder(cSyncJob, cSyncFolder)
-                ' The state file is added last with an empty hash, which never matches a server
-                ' hash.
-                dicTempFolder.Add(GetVertretungsplanSyncInfoFilePath(cSyncJob), String.Empty)
+                ' The state file is added last, and only when it was written, with an empty hash,
+                ' which never matches a server hash.
+                If SaveSyncFolder(cSyncJob, cSyncFolder) Then
+                    dicTempFolder.Add(GetVertretungsplanSyncInfoFilePath(cSyncJob), String.Empty)
+                End If
             End If
             _log.Debug("GetSyncFiles ENDE")
             Return dicTempFolder
@@ -572,6 +579,8 @@ Namespace BomManagement
             Catch ex As Exception
                 _log.Error("Fehler bei GetOriginalFilesFromPath")
                 _log.Error(ex)
+                ' An incomplete list would drop the unread files from the sync state and the upload.
+                Throw New clsExportverzeichnisUngueltigException(String.Format("Exportverzeichnis ""{1}"" vom Sync ""{0}"" existiert nicht oder es ist kein Zugriff möglich.", cSyncJob.Name, sPath))
             End Try
             _log.Debug("GetOriginalFilesFromPath ENDE, Anzahl der Dateien: {0}", dicRet.Count)
             Return dicRet

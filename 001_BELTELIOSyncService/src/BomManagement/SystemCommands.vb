@@ -16,8 +16,12 @@ Namespace BomManagement
             Try
                 If System.Diagnostics.Process.GetProcessesByName(sName).Length > 0 Then
                     For Each Prozess As Process In System.Diagnostics.Process.GetProcessesByName(sName)
-                        Prozess.Kill()
-                        Log.Info(DateTime.Now.ToString & ": Prozess beenden " & sName)
+                        Try
+                            Prozess.Kill()
+                            Log.Info(DateTime.Now.ToString & ": Prozess beenden " & sName)
+                        Catch ex As Exception
+                            Log.Error(ex, "Fehler beim Beenden des Prozesses " & sName)
+                        End Try
                     Next
 
                 End If
@@ -31,10 +35,14 @@ Namespace BomManagement
             Try
                 If System.Diagnostics.Process.GetProcessesByName(sName).Length > 0 Then
                     For Each Prozess As Process In System.Diagnostics.Process.GetProcessesByName(sName)
-                        If Prozess.StartTime > dtStartTime Then
-                            Prozess.Kill()
-                            Log.Info(DateTime.Now.ToString & ": Prozess beenden " & sName)
-                        End If
+                        Try
+                            If Prozess.StartTime > dtStartTime Then
+                                Prozess.Kill()
+                                Log.Info(DateTime.Now.ToString & ": Prozess beenden " & sName)
+                            End If
+                        Catch ex As Exception
+                            Log.Error(ex, "Fehler beim Beenden des Prozesses " & sName)
+                        End Try
                     Next
 
                 End If

@@ -122,9 +122,10 @@ Namespace BomManagement.Server
                 _log.Error(ex.Status.ToString)
                 _log.Error(ex)
                 If ex.Response IsNot Nothing Then
-                    Dim responseReader As New StreamReader(ex.Response.GetResponseStream)
-                    Dim sResponse As String = responseReader.ReadToEnd()
-                    _log.Error(sResponse)
+                    Using responseReader As New StreamReader(ex.Response.GetResponseStream)
+                        Dim sResponse As String = responseReader.ReadToEnd()
+                        _log.Error(sResponse)
+                    End Using
                 End If
                 Throw New clsServerNichtErreichbarException
             Catch ex As Exception
@@ -181,9 +182,10 @@ Namespace BomManagement.Server
                     _log.Error(ex.Status.ToString)
                     _log.Error(ex)
                     If ex.Response IsNot Nothing Then
-                        Dim responseReader As New StreamReader(ex.Response.GetResponseStream)
-                        Dim sResponse As String = responseReader.ReadToEnd()
-                        _log.Error(sResponse)
+                        Using responseReader As New StreamReader(ex.Response.GetResponseStream)
+                            Dim sResponse As String = responseReader.ReadToEnd()
+                            _log.Error(sResponse)
+                        End Using
                     End If
                     Throw New clsServerNichtErreichbarException
                 Catch ex As Exception
@@ -217,9 +219,10 @@ Namespace BomManagement.Server
                     _log.Error(ex.Status.ToString)
                     _log.Error(ex)
                     If ex.Response IsNot Nothing Then
-                        Dim responseReader As New StreamReader(ex.Response.GetResponseStream)
-                        Dim sResponse As String = responseReader.ReadToEnd()
-                        _log.Error(sResponse)
+                        Using responseReader As New StreamReader(ex.Response.GetResponseStream)
+                            Dim sResponse As String = responseReader.ReadToEnd()
+                            _log.Error(sResponse)
+                        End Using
                     End If
                     Throw New clsServerNichtErreichbarException
                 Catch ex As Exception
@@ -327,7 +330,7 @@ Namespace BomManagement.Server
             Try
                 job.ComLocalHostname = (My.Computer.Name)
             Catch ex As Exception
-                job.OsVersion = ("unbekannt")
+                job.ComLocalHostname = ("unbekannt")
             End Try
             Return job
         End Function
@@ -382,7 +385,7 @@ Namespace BomManagement.Server
             Try
                 job.ComLocalHostname = (My.Computer.Name)
             Catch ex As Exception
-                job.OsVersion = ("unbekannt")
+                job.ComLocalHostname = ("unbekannt")
             End Try
             Return job
         End Function

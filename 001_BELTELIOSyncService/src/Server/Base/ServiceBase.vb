@@ -46,7 +46,7 @@ Public Class ServiceBase
             ' MyServer stays Nothing when the setting is empty, names a host absent from the list,
             ' or reading it fails.
             Dim sDefaultServerHostName As String = clsSettingManager.GetSetting("MyServer", String.Empty)
-            If sDefaultServerHostName IsNot String.Empty Then
+            If sDefaultServerHostName <> String.Empty Then
                 _log.Debug("Defaultserver ausgelesen. Es wird nur eine Verbindung zu diesem Server aufgebaut. {0}", sDefaultServerHostName)
                 _cMyServer = _lstServer.GetServerByHostName(sDefaultServerHostName)
             Else
