@@ -16,6 +16,7 @@ Namespace BomManagement
         Private ReadOnly _log As NLog.Logger = NLog.LogManager.GetCurrentClassLogger()
         Private ReadOnly _sSettingsPath As String
         Private Const StructXmlFileName As String = "struct.txt"
+        Private Const ExportverzeichnisUngueltigText As String = "Exportverzeichnis ""{1}"" vom Sync ""{0}"" existiert nicht oder es ist kein Zugriff möglich."
 
         Public Sub New(ByVal sSettingsPath As String)
             _log.Info("Sync Info Manager wird erstellt. SettingsPath: {0}", sSettingsPath)
@@ -312,7 +313,7 @@ Namespace BomManagement
                             End If
                         Else
                             _log.Warn("{0} Quellverzeichnis existiert nicht, {1}", cSyncJob.ID, cSyncFolder.LocalFolderPath)
-                            Dim sError As String = String.Format("Exportverzeichnis ""{1}"" vom Sync ""{0}"" existiert nicht oder es ist kein Zugriff möglich.", cSyncJob.Name, cSyncFolder.LocalFolderPath)
+                            Dim sError As String = String.Format(ExportverzeichnisUngueltigText, cSyncJob.Name, cSyncFolder.LocalFolderPath)
                             _log.Warn(sError)
                             Throw New clsExportverzeichnisUngueltigException(sError)
                         End If
@@ -580,7 +581,7 @@ Namespace BomManagement
                 _log.Error("Fehler bei GetOriginalFilesFromPath")
                 _log.Error(ex)
                 ' An incomplete list would drop the unread files from the sync state and the upload.
-                Throw New clsExportverzeichnisUngueltigException(String.Format("Exportverzeichnis ""{1}"" vom Sync ""{0}"" existiert nicht oder es ist kein Zugriff möglich.", cSyncJob.Name, sPath))
+                Throw New clsExportverzeichnisUngueltigException(String.Format(ExportverzeichnisUngueltigText, cSyncJob.Name, sPath))
             End Try
             _log.Debug("GetOriginalFilesFromPath ENDE, Anzahl der Dateien: {0}", dicRet.Count)
             Return dicRet
