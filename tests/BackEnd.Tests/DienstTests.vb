@@ -11,9 +11,9 @@ Public Class DienstTests
     Private ReadOnly _sProgramm As String = NeuerOrdner()
 
     Public Sub New()
-        ' tests/BackEnd.Tests/bin/<Configuration>/net48 beside 002_BralaNia/src/bin/<Configuration>/net48
+        ' tests/BackEnd.Tests/bin/<Configuration>/net48 beside BralaNia/bin/<Configuration>/net48
         Dim diTest As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
-        Dim sBuild As String = Path.Combine(diTest.Parent.Parent.Parent.Parent.Parent.FullName, "002_BralaNia", "src", "bin", diTest.Parent.Name, "net48")
+        Dim sBuild As String = Path.Combine(diTest.Parent.Parent.Parent.Parent.Parent.FullName, "BralaNia", "bin", diTest.Parent.Name, "net48")
         For Each sDatei As String In Directory.GetFiles(sBuild)
             File.Copy(sDatei, Path.Combine(_sProgramm, Path.GetFileName(sDatei)))
         Next

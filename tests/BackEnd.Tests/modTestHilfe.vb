@@ -6,7 +6,7 @@ Imports BELTELIO.WebServerStub
 
 ''' <summary>
 ''' Helpers of the tests: temporary folders, jobs, a free port, a listener that answers with the
-''' status code its path names, and 001's settings.
+''' status code its path names, and BELTELIO.SyncService's settings.
 ''' </summary>
 Public Module modTestHilfe
 
@@ -59,7 +59,7 @@ Public Module modTestHilfe
         Return cListener
     End Function
 
-    ''' <summary> Sets one of 001's settings for the duration of a test; Dispose restores it. </summary>
+    ''' <summary> Sets one of BELTELIO.SyncService's settings for the duration of a test; Dispose restores it. </summary>
     Public Function Setze(ByVal sName As String, ByVal oWert As Object) As IDisposable
         Dim cSettings = BELTELIO.SyncService.My.MySettings.Default
         Dim oAlt As Object = cSettings(sName)
