@@ -77,7 +77,7 @@ Public Class clsBELTELIOKeineVerbindung
     Inherits System.Exception
 
     Public Sub New()
-        MyBase.New(String.Format("Server nicht erreichbar"))
+        MyBase.New("Server nicht erreichbar")
     End Sub
 
 End Class
@@ -87,7 +87,7 @@ Public Class clsBELTELIOProxyProblem
     Inherits System.Exception
 
     Public Sub New()
-        MyBase.New(String.Format("Proxyauthentifizierung erforderlich"))
+        MyBase.New("Proxyauthentifizierung erforderlich")
     End Sub
 
 End Class

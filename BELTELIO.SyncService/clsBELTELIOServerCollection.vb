@@ -52,8 +52,7 @@ Public Class clsBELTELIOServerCollection
         If (File.Exists(sPath)) Then
             Using sr As New StreamReader(sPath)
                 Dim xser As New XmlSerializer(GetType(clsBELTELIOServerCollection))
-                Dim cImage As clsBELTELIOServerCollection = CType(xser.Deserialize(sr), clsBELTELIOServerCollection)
-                Return cImage
+                Return CType(xser.Deserialize(sr), clsBELTELIOServerCollection)
             End Using
         End If
         Return Nothing

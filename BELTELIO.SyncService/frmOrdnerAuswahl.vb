@@ -108,7 +108,7 @@ Public Class frmOrdnerAuswahl
             cAuftragAuswahl.lblExportName.Text = cVertretungsplan.Name
 
 
-            ' Guard for now
+            ' A read-only job is shown but cannot be changed.
             cAuftragAuswahl.Enabled = Not cVertretungsplan.IsReadOnly
 
             ' The first 100 rows go on the panel; later ones wait in _listAuftraegeRest for
@@ -190,10 +190,9 @@ Public Class frmOrdnerAuswahl
                                     cAuftrag.txtFolder.BackColor = Color.Gray
                                 End If
                             End If
-                            Dim localFolderPath As String = folder
                             ' Each job is saved as soon as it passes, so valid jobs stay saved
                             ' even when another one fails and the dialog stays open.
-                            _cSyncInfoManager.CreateOrLoadSyncFolderAndSave(cAuftrag.Vertretungsplan, active, unterordner, autoupdate, localFolderPath)
+                            _cSyncInfoManager.CreateOrLoadSyncFolderAndSave(cAuftrag.Vertretungsplan, active, unterordner, autoupdate, folder)
                         Else
                             aborted = True
                             cAuftrag.txtFolder.BackColor = Color.LightPink
@@ -226,8 +225,7 @@ Public Class frmOrdnerAuswahl
 
     Private Sub btnLoadNext_Click(sender As Object, e As EventArgs) Handles btnLoadNext.Click
 
-        ' Subtracting -1 adds one.
-        actualPage -= -1
+        actualPage += 1
         lblPaging.Text = String.Format(_pagingLabelTemplate, actualPage, maxPages)
         PageSyncSettings(PagingDirection.Forward)
     End Sub

@@ -42,7 +42,7 @@ Namespace BomManagement
                 If wex.Response IsNot Nothing Then wex.Response.Close()
                 Select Case wex.Status
                     Case WebExceptionStatus.ProtocolError
-                        If wex.ToString.IndexOf(CType(407, String)) > -1 Then
+                        If wex.ToString.IndexOf("407") > -1 Then
                             Throw New clsBELTELIOProxyProblem()
 
                         Else

@@ -68,13 +68,13 @@ Namespace BomManagement
             End If
         End Sub
 
-        Private Function ReplaceStringsinXml(ByVal sXml As String, sStartString As String, sEndString As String)
+        Private Function ReplaceStringsinXml(ByVal sXml As String, sStartString As String, sEndString As String) As String
             If sXml.IndexOf(sStartString, StringComparison.Ordinal) > -1 Then
-                Dim starIndex As Integer = sXml.IndexOf(sStartString, StringComparison.Ordinal) + sStartString.Length
+                Dim startIndex As Integer = sXml.IndexOf(sStartString, StringComparison.Ordinal) + sStartString.Length
                 Dim endIndex As Integer = sXml.LastIndexOf(sEndString, StringComparison.Ordinal)
                 ' Without a closing tag after the value, everything behind the opening tag is masked.
-                If endIndex < starIndex Then endIndex = sXml.Length
-                Return sXml.Substring(0, starIndex) & "*****" & sXml.Substring(endIndex)
+                If endIndex < startIndex Then endIndex = sXml.Length
+                Return sXml.Substring(0, startIndex) & "*****" & sXml.Substring(endIndex)
             Else
                 Return sXml
             End If

@@ -27,7 +27,7 @@ Namespace BomManagement
         ''' Returns "#" for a deactivated job, the root-derived path when both root settings are
         ''' set, or an empty string when nothing is known.
         ''' </summary>
-        Public Function GetQuellverzeichnis(ByVal fs As FileService, ByVal cSyncJob As SyncJob, sRootPath As String)
+        Public Function GetQuellverzeichnis(ByVal fs As FileService, ByVal cSyncJob As SyncJob, sRootPath As String) As String
             Return GetLocalQuellverzeichnis(fs, cSyncJob, sRootPath)
         End Function
 
@@ -437,10 +437,10 @@ Namespace BomManagement
             }
         End Function
 
-        Private Function CopySyncFiles(ByVal sQuellPath As String, ByVal sZielPath As String, ByVal lstSyncFiles As Dictionary(Of String, String), ByRef sfSyncFolder As SyncFolder) As Dictionary(Of String, String)
+        Private Function CopySyncFiles(ByVal sQuellPath As String, ByVal sZielPath As String, ByVal dicSyncFiles As Dictionary(Of String, String), ByRef sfSyncFolder As SyncFolder) As Dictionary(Of String, String)
             _log.Debug("CopySyncFiles START")
             Dim dicRet As New Dictionary(Of String, String)
-            For Each sOriginalFile As String In lstSyncFiles.Keys
+            For Each sOriginalFile As String In dicSyncFiles.Keys
                 If Not sfSyncFolder Is Nothing Then
                     Dim fiOriginal As FileInfo = New FileInfo(sOriginalFile)
                     If fiOriginal.Exists Then
@@ -592,23 +592,23 @@ Namespace BomManagement
         ''' date when there are none.
         ''' </summary>
         Private Function GetNewestFile(ByVal files As FileInfo()) As DateTime
-            Dim iReturn As Date = CDate("01.01.1900")
+            Dim dtReturn As Date = CDate("01.01.1900")
             For i As Integer = 0 To files.Length - 1
                 Dim fi As FileInfo
                 Try
                     fi = files(i)
                     If Not fi.Extension.ToLower = ".beltelio" Then
-                        If fi.LastWriteTime > iReturn Then
-                            iReturn = fi.LastWriteTime
+                        If fi.LastWriteTime > dtReturn Then
+                            dtReturn = fi.LastWriteTime
                         End If
                     End If
                 Catch ex As Exception
                     ' If a file cannot be read, the result becomes the current time, so the age
                     ' window then counts back from now.
-                    iReturn = DateTime.Now
+                    dtReturn = DateTime.Now
                 End Try
             Next
-            Return iReturn
+            Return dtReturn
         End Function
 
 #End Region

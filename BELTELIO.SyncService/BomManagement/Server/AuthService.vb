@@ -92,14 +92,14 @@ Namespace BomManagement.Server
 
 
         Private Function CheckUserAuthAllServer(sUserName As String, sPassword As String) As Boolean
-            For Each cSync As clsBELTELIOServer In ServerList
+            For Each cServer As clsBELTELIOServer In ServerList
                 Try
-                    If CheckUserAuthServer(cSync, sUserName, sPassword) Then
-                        SetMyServer(cSync)
+                    If CheckUserAuthServer(cServer, sUserName, sPassword) Then
+                        SetMyServer(cServer)
                         Return True
                     End If
                 Catch ex As Exception
-                    _log.Error("{0} nicht erreichbar", cSync.HostName)
+                    _log.Error("{0} nicht erreichbar", cServer.HostName)
                     _log.Error(ex)
                 End Try
             Next
@@ -240,15 +240,15 @@ Namespace BomManagement.Server
             _log.Info("GetUserInfosServerAllServer: {0}", guidServiceKennungId)
 
 
-            For Each cSyncHost In ServerList
+            For Each cServer In ServerList
                 Try
-                    Dim cList = GetUserInfosServer(cSyncHost, guidServiceKennungId)
+                    Dim cList = GetUserInfosServer(cServer, guidServiceKennungId)
                     If cList IsNot Nothing AndAlso cList.Count > 0 Then
-                        SetMyServer(cSyncHost)
+                        SetMyServer(cServer)
                         Return cList
                     End If
                 Catch ex As Exception
-                    _log.Error("{0} nicht erreichbar", cSyncHost.HostName)
+                    _log.Error("{0} nicht erreichbar", cServer.HostName)
                     _log.Error(ex)
                 End Try
             Next
@@ -257,10 +257,10 @@ Namespace BomManagement.Server
         End Function
 
 
-        Private Function GetUserInfosServer(sServer As clsBELTELIOServer, guidServiceKennungId As Guid) As List(Of SyncService.UserInfo)
+        Private Function GetUserInfosServer(cServer As clsBELTELIOServer, guidServiceKennungId As Guid) As List(Of SyncService.UserInfo)
             Dim cListe As New List(Of SyncService.UserInfo)
-            If sServer IsNot Nothing Then
-                _cSyncService.Url = sServer.GetServerServiceUrl()
+            If cServer IsNot Nothing Then
+                _cSyncService.Url = cServer.GetServerServiceUrl()
                 Try
                     Dim response = _cSyncService.GetUserInfo(guidServiceKennungId)
                     If response IsNot Nothing Then
@@ -279,113 +279,111 @@ Namespace BomManagement.Server
         End Function
 
 
-        Private Function FillUpdateObjectJob(sUserName As String, sPasswort As String, guidServicekennung As String, guidJobId As Guid) As SyncService.GetSyncJobRequest
+        Private Function FillUpdateObjectJob(sUserName As String, sPasswort As String, sServicekennung As String, guidJobId As Guid) As SyncService.GetSyncJobRequest
             Dim job As New SyncService.GetSyncJobRequest()
             job.JobId = guidJobId
             job.AppDate = Date.Now
-            job.AppLicense = guidServicekennung.ToString()
+            job.AppLicense = sServicekennung
             job.AppName = sUserName
             job.AppPassword = sPasswort
             Try
                 job.AppCpuUsage = Systeminfos.GetCpuUsage()
             Catch ex As Exception
-                job.AppCpuUsage = CType(0, String)
+                job.AppCpuUsage = "0"
             End Try
             Try
-                job.AppMemory = (Systeminfos.GetMemoryUsage())
+                job.AppMemory = Systeminfos.GetMemoryUsage()
             Catch ex As Exception
-                job.AppMemory = (CType(0, String))
+                job.AppMemory = "0"
             End Try
             Try
-                Dim version As String = guidServicekennung
-                job.AppVersion = version
+                job.AppVersion = sServicekennung
             Catch ex As Exception
-                job.AppVersion = ("unbekannt")
+                job.AppVersion = "unbekannt"
             End Try
             Try
-                job.ComMacAddress = (Systeminfos.GetMacAdresse())
+                job.ComMacAddress = Systeminfos.GetMacAdresse()
             Catch ex As Exception
-                job.ComMacAddress = ("unbekannt")
+                job.ComMacAddress = "unbekannt"
             End Try
             Try
-                job.ComLocalIpAddress = (Systeminfos.GetIpAdresse())
+                job.ComLocalIpAddress = Systeminfos.GetIpAdresse()
             Catch ex As Exception
-                job.ComLocalIpAddress = ("unbekannt")
+                job.ComLocalIpAddress = "unbekannt"
             End Try
             Try
-                job.OsFullName = (My.Computer.Info.OSFullName)
+                job.OsFullName = My.Computer.Info.OSFullName
             Catch ex As Exception
-                job.OsFullName = ("unbekannt")
+                job.OsFullName = "unbekannt"
             End Try
             Try
-                job.OsPlatform = (My.Computer.Info.OSPlatform)
+                job.OsPlatform = My.Computer.Info.OSPlatform
             Catch ex As Exception
-                job.OsPlatform = ("unbekannt")
+                job.OsPlatform = "unbekannt"
             End Try
             Try
-                job.OsVersion = (My.Computer.Info.OSVersion)
+                job.OsVersion = My.Computer.Info.OSVersion
             Catch ex As Exception
-                job.OsVersion = ("unbekannt")
+                job.OsVersion = "unbekannt"
             End Try
             Try
-                job.ComLocalHostname = (My.Computer.Name)
+                job.ComLocalHostname = My.Computer.Name
             Catch ex As Exception
-                job.ComLocalHostname = ("unbekannt")
+                job.ComLocalHostname = "unbekannt"
             End Try
             Return job
         End Function
 
-        Private Function FillUpdateObjectJobs(sUserName As String, sPasswort As String, guidServicekennung As String) As SyncService.GetSyncJobsRequest
+        Private Function FillUpdateObjectJobs(sUserName As String, sPasswort As String, sServicekennung As String) As SyncService.GetSyncJobsRequest
             Dim job As New SyncService.GetSyncJobsRequest()
             job.AppDate = Date.Now
-            job.AppLicense = guidServicekennung.ToString()
+            job.AppLicense = sServicekennung
             job.AppName = sUserName
             job.AppPassword = sPasswort
             Try
                 job.AppCpuUsage = Systeminfos.GetCpuUsage()
             Catch ex As Exception
-                job.AppCpuUsage = CType(0, String)
+                job.AppCpuUsage = "0"
             End Try
             Try
-                job.AppMemory = (Systeminfos.GetMemoryUsage())
+                job.AppMemory = Systeminfos.GetMemoryUsage()
             Catch ex As Exception
-                job.AppMemory = (CType(0, String))
+                job.AppMemory = "0"
             End Try
             Try
-                Dim version As String = guidServicekennung
-                job.AppVersion = version
+                job.AppVersion = sServicekennung
             Catch ex As Exception
-                job.AppVersion = ("unbekannt")
+                job.AppVersion = "unbekannt"
             End Try
             Try
-                job.ComMacAddress = (Systeminfos.GetMacAdresse())
+                job.ComMacAddress = Systeminfos.GetMacAdresse()
             Catch ex As Exception
-                job.ComMacAddress = ("unbekannt")
+                job.ComMacAddress = "unbekannt"
             End Try
             Try
-                job.ComLocalIpAddress = (Systeminfos.GetIpAdresse())
+                job.ComLocalIpAddress = Systeminfos.GetIpAdresse()
             Catch ex As Exception
-                job.ComLocalIpAddress = ("unbekannt")
+                job.ComLocalIpAddress = "unbekannt"
             End Try
             Try
-                job.OsFullName = (My.Computer.Info.OSFullName)
+                job.OsFullName = My.Computer.Info.OSFullName
             Catch ex As Exception
-                job.OsFullName = ("unbekannt")
+                job.OsFullName = "unbekannt"
             End Try
             Try
-                job.OsPlatform = (My.Computer.Info.OSPlatform)
+                job.OsPlatform = My.Computer.Info.OSPlatform
             Catch ex As Exception
-                job.OsPlatform = ("unbekannt")
+                job.OsPlatform = "unbekannt"
             End Try
             Try
-                job.OsVersion = (My.Computer.Info.OSVersion)
+                job.OsVersion = My.Computer.Info.OSVersion
             Catch ex As Exception
-                job.OsVersion = ("unbekannt")
+                job.OsVersion = "unbekannt"
             End Try
             Try
-                job.ComLocalHostname = (My.Computer.Name)
+                job.ComLocalHostname = My.Computer.Name
             Catch ex As Exception
-                job.ComLocalHostname = ("unbekannt")
+                job.ComLocalHostname = "unbekannt"
             End Try
             Return job
         End Function

@@ -35,12 +35,12 @@ Public Class ServiceBase
 
         ' Order matters: the local Server.xml is read first, because GetServerList() may delete
         ' and re-download it. The local entries win on duplicate host names.
-        Dim clsM1 As New ServerManager(_bUseProxy, _cProxy)
+        Dim cServerManager As New ServerManager(_bUseProxy, _cProxy)
 
         _lstServer = New clsBELTELIOServerCollection()
         _log.Debug("lokale Serverliste wird ausgelesen")
-        _lstServer = clsM1.GetServerList(clsM1.GetLocalServerListPath())
-        _lstServer.MergeServer(clsM1.GetServerList())
+        _lstServer = cServerManager.GetServerList(cServerManager.GetLocalServerListPath())
+        _lstServer.MergeServer(cServerManager.GetServerList())
 
         Try
             ' MyServer stays Nothing when the setting is empty, names a host absent from the list,
@@ -89,10 +89,10 @@ Public Class ServiceBase
     ''' <summary>
     ''' Without a proxy the service is left unchanged; with one it uses the proxy's credentials.
     ''' </summary>
-    Public Sub SetWebServiceAuthentication(ByRef sService As SoapHttpClientProtocol)
+    Public Sub SetWebServiceAuthentication(ByRef cService As SoapHttpClientProtocol)
         If _bUseProxy Then
-            sService.Proxy = _cProxy
-            sService.Credentials = sService.Proxy.Credentials
+            cService.Proxy = _cProxy
+            cService.Credentials = cService.Proxy.Credentials
         End If
     End Sub
 End Class
