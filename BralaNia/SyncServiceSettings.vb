@@ -16,16 +16,16 @@ Public Class SyncServiceSettings
         Get
             Return _sSyncSettingsPath
         End Get
-        Set(ByVal sPath As String)
-            _sSyncSettingsPath = sPath
+        Set(ByVal value As String)
+            _sSyncSettingsPath = value
         End Set
     End Property
     Property UserName() As String
         Get
             Return _sUserName
         End Get
-        Set(ByVal UName As String)
-            _sUserName = UName
+        Set(ByVal value As String)
+            _sUserName = value
         End Set
     End Property
 
@@ -34,8 +34,8 @@ Public Class SyncServiceSettings
         Get
             Return _sPassword
         End Get
-        Set(ByVal Pass As String)
-            _sPassword = Pass
+        Set(ByVal value As String)
+            _sPassword = value
         End Set
     End Property
 
@@ -142,10 +142,9 @@ Public Class SyncServiceSettings
     ''' Resolves the file next to the executing assembly rather than the current directory. A
     ''' service's working directory is usually not its install folder.
     ''' </summary>
-    Public Shared Function GetSavePath()
+    Public Shared Function GetSavePath() As String
         Dim dirInfo As New IO.DirectoryInfo(IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location))
-        Dim output As String = IO.Path.Combine(dirInfo.FullName, SettingsFileName)
-        Return output
+        Return IO.Path.Combine(dirInfo.FullName, SettingsFileName)
     End Function
 
     Public Sub SaveConfig()
@@ -159,9 +158,7 @@ Public Class SyncServiceSettings
     Public Shared Function LoadConfig() As SyncServiceSettings
         Dim sSettingsPath As String = GetSavePath()
         If IO.File.Exists(sSettingsPath) Then
-            Dim Hilfs As SyncServiceSettings = New SyncServiceSettings()
-            Dim APS As SyncServiceSettings = CType(LoadObject(sSettingsPath, Hilfs), SyncServiceSettings)
-            Return APS
+            Return CType(LoadObject(sSettingsPath, New SyncServiceSettings()), SyncServiceSettings)
         Else
             Return Nothing
         End If
@@ -174,9 +171,9 @@ Public Class SyncServiceSettings
         If Not IO.File.Exists(sPath) Then
             Return Nothing
         End If
-        Using fileStream As New IO.StreamReader(sPath)
-            Dim x As XmlSerializer = New XmlSerializer(obj.GetType())
-            obj = x.Deserialize(fileStream)
+        Using sr As New IO.StreamReader(sPath)
+            Dim xser As XmlSerializer = New XmlSerializer(obj.GetType())
+            obj = xser.Deserialize(sr)
         End Using
         Return obj
     End Function
@@ -186,11 +183,11 @@ Public Class SyncServiceSettings
     ''' survives.
     ''' </summary>
     Public Sub SaveObject(ByVal sPath As String, ByVal obj As Object)
-        Dim fileStream As New IO.StreamWriter(sPath)
+        Dim sw As New IO.StreamWriter(sPath)
 
-        Dim x As XmlSerializer = New XmlSerializer(obj.GetType())
-        x.Serialize(fileStream, obj)
-        fileStream.Close()
+        Dim xser As XmlSerializer = New XmlSerializer(obj.GetType())
+        xser.Serialize(sw, obj)
+        sw.Close()
     End Sub
 
 
