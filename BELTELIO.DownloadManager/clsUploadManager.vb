@@ -13,9 +13,9 @@ Public Class clsUploadManager
     Public Event FileUploadStarted(ByVal guidJobKey As System.Guid, ByVal sFileName As String)
     Public Event FileUploadProgressChanged(ByVal guidJobKey As System.Guid, ByVal iProzent As Integer)
     Public Event FileUploadComplete(ByVal guidJobKey As System.Guid, ByVal sFileName As String)
-    Public Event FilesUploadComplete(ByVal guidJobKey As System.Guid, ByVal sFiles As List(Of clsUploadFile), ByVal bTempFile As Boolean, ByVal iErrorCount As Integer, ByVal exLastError As Exception)
+    Public Event FilesUploadComplete(ByVal guidJobKey As System.Guid, ByVal lstFiles As List(Of clsUploadFile), ByVal bTempFile As Boolean, ByVal iErrorCount As Integer, ByVal exLastError As Exception)
 
-    Private _dl As WebClient = New WebClient()
+    Private _cWebClient As WebClient = New WebClient()
     Private _sCurrentPath As String
     Private _iCurrentUpload As Integer
     Private ReadOnly _sUploadUrl As String
@@ -36,7 +36,7 @@ Public Class clsUploadManager
         _sUploadUrl = sUploadUrl
         _bTempFile = False
 
-        SetHeader(_dl)
+        SetHeader(_cWebClient)
     End Sub
     ''' <summary>
     ''' für Live-Updates temporär herunterladen
@@ -125,7 +125,7 @@ Public Class clsUploadManager
             Else
                 sNewUrl = String.Format("{0}&Multi=true&New=false&Com=false", _sUploadUrl)
             End If
-            Dim uriDownloadUrl = New Uri(sNewUrl)
+            Dim uriUploadUrl = New Uri(sNewUrl)
 
             RaiseEvent FileUploadStarted(guidJobKey, _sCurrentPath)
 
@@ -134,17 +134,17 @@ Public Class clsUploadManager
             UpdateProgressFiles(_lstfiles(i).Path)
 
             If _bAsync Then
-                _dl.UploadFileAsync(uriDownloadUrl, _lstfiles(i).Path)
+                _cWebClient.UploadFileAsync(uriUploadUrl, _lstfiles(i).Path)
             Else
                 ' WebClient raises UploadFileCompleted only for async uploads, so a sync upload
                 ' reports its end and its error to FileComplete itself.
                 Dim exUpload As Exception = Nothing
                 Try
-                    _dl.UploadFile(uriDownloadUrl, _lstfiles(i).Path)
+                    _cWebClient.UploadFile(uriUploadUrl, _lstfiles(i).Path)
                 Catch ex As WebException
                     exUpload = ex
                 End Try
-                FileComplete(_dl, New System.ComponentModel.AsyncCompletedEventArgs(exUpload, False, Nothing))
+                FileComplete(_cWebClient, New System.ComponentModel.AsyncCompletedEventArgs(exUpload, False, Nothing))
             End If
         End If
     End Sub
@@ -153,43 +153,43 @@ Public Class clsUploadManager
     ''' </summary>
     Public Sub NoFiles()
         ' Sends a plain request to the bare upload URL and closes the response unread.
-        _dl.OpenRead(_sUploadUrl).Close()
+        _cWebClient.OpenRead(_sUploadUrl).Close()
     End Sub
 
-    Friend Shared Sub SetHeader(ByRef dl As WebClient)
-        If dl.Headers.Item("user-agent") IsNot Nothing Then
-            dl.Headers.Item("user-agent") = "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0"
+    Friend Shared Sub SetHeader(ByRef cWebClient As WebClient)
+        If cWebClient.Headers.Item("user-agent") IsNot Nothing Then
+            cWebClient.Headers.Item("user-agent") = "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0"
         Else
-            dl.Headers.Add("user-agent", "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0")
+            cWebClient.Headers.Add("user-agent", "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0")
         End If
     End Sub
 
     ''' <summary>
     ''' starten des Upload prozesses
     ''' </summary>
-    Public Sub Upload(ByVal guidJobKey As System.Guid, ByVal sPathForSatusFile As String)
+    Public Sub Upload(ByVal guidJobKey As System.Guid, ByVal sPathForStatusFile As String)
         ' Any failure inside the check returns False, so the upload then goes ahead.
-        If Not UploadIsInProgress(sPathForSatusFile) Then
+        If Not UploadIsInProgress(sPathForStatusFile) Then
             _iFileErrorCount = 0
             _exLastError = Nothing
             ' The handlers below are attached only to this new client, so each run receives
             ' exactly one of each event.
-            _dl = New WebClient()
+            _cWebClient = New WebClient()
 
             'Set HttpWebRequest headers
-            SetHeader(_dl)
-            If _dl.Headers.Item("user-agent") IsNot Nothing Then
-                _dl.Headers.Item("user-agent") = "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0"
+            SetHeader(_cWebClient)
+            If _cWebClient.Headers.Item("user-agent") IsNot Nothing Then
+                _cWebClient.Headers.Item("user-agent") = "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0"
             Else
-                _dl.Headers.Add("user-agent", "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0")
+                _cWebClient.Headers.Add("user-agent", "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0")
             End If
 
             If _bUseProxy Then
-                _dl.Proxy = _wbProxy
+                _cWebClient.Proxy = _wbProxy
             End If
 
-            AddHandler _dl.UploadProgressChanged, AddressOf StartFileProgressChanged
-            AddHandler _dl.UploadFileCompleted, AddressOf FileComplete
+            AddHandler _cWebClient.UploadProgressChanged, AddressOf StartFileProgressChanged
+            AddHandler _cWebClient.UploadFileCompleted, AddressOf FileComplete
             _guidJobKey = guidJobKey
             ' Async mode starts only the first file and FileComplete chains the rest. Sync mode
             ' sends every file in this loop.
@@ -207,14 +207,14 @@ Public Class clsUploadManager
         End If
 
     End Sub
-    Private Function UploadIsInProgress(sPathForSatusFile As String) As Boolean
+    Private Function UploadIsInProgress(sPathForStatusFile As String) As Boolean
         Try
             _log.Info("UploadIsInProgress START")
-            Dim dir As New System.IO.DirectoryInfo(sPathForSatusFile)
+            Dim dir As New System.IO.DirectoryInfo(sPathForStatusFile)
 
             ' This sets the marker path used by every later write and delete. Before Upload has
             ' run, those calls fail and are only logged.
-            _fiPathProgressFile = New FileInfo(System.IO.Path.Combine(sPathForSatusFile, String.Format("{0}.progress", My.Computer.Name)))
+            _fiPathProgressFile = New FileInfo(System.IO.Path.Combine(sPathForStatusFile, String.Format("{0}.progress", My.Computer.Name)))
 
             ' This computer's own marker never blocks. Another computer's marker blocks if it is
             ' less than 3 minutes old, and older ones are deleted as stale.
