@@ -178,11 +178,6 @@ Public Class clsUploadManager
 
             'Set HttpWebRequest headers
             SetHeader(_cWebClient)
-            If _cWebClient.Headers.Item("user-agent") IsNot Nothing Then
-                _cWebClient.Headers.Item("user-agent") = "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0"
-            Else
-                _cWebClient.Headers.Add("user-agent", "Mozilla/5.0 (Windows NT 6.1; Win64; x64; rv:25.0) Gecko/20100101 Firefox/25.0")
-            End If
 
             If _bUseProxy Then
                 _cWebClient.Proxy = _wbProxy
